@@ -194,11 +194,10 @@ Public Class Form1
         Timer1.Interval = Timer1.Interval * 0.8
         For i = 1 To 10
             ' j is 1..1440, one value per cell of the 45x32 grid. The row is (j-1)\45+1, so j=1440
-            ' gives row 32. The column is j Mod 44 + 1, which is 1..44, so column 45 never gets an
-            ' apple.
+            ' gives row 32. The column is (j-1) Mod 45 + 1, which is 1..45.
             j = Int(Rnd() * 1440) + 1
             m = Int((j - 1) / 45) + 1
-            n = j Mod 44 + 1
+            n = (j - 1) Mod 45 + 1
             apple(n, m) = 1
             apple_location(i, 1) = n : apple_location(i, 2) = m
         Next

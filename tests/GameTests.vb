@@ -155,4 +155,20 @@ Public Class GameTests
         Next
     End Sub
 
+    <Fact> Sub ApplesLandOnEveryColumnOfTheBoard()
+        Dim f = StartGame()
+        Dim columns As New HashSet(Of Integer)
+        For game = 1 To 100
+            GameTimer(f).Enabled = False
+            ClickStart(f)
+            Dim location(,) As Integer = Field(f, "apple_location")
+            For i = 1 To 10
+                Assert.InRange(location(i, 1), 1, 45)
+                Assert.InRange(location(i, 2), 1, 32)
+                columns.Add(location(i, 1))
+            Next
+        Next
+        Assert.Contains(45, columns)
+    End Sub
+
 End Class
