@@ -207,6 +207,8 @@ Public Class Form1
     Private Sub set_start()
 
         n_level = 0
+        score = 0
+        ReDim apple(50, 40)
         Timer1.Enabled = True
         ' The interval is set before create_apple scales it, so level 1 runs at 400 ms.
         Timer1.Interval = 500

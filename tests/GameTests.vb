@@ -171,4 +171,22 @@ Public Class GameTests
         Assert.Contains(45, columns)
     End Sub
 
+    <Fact> Sub ANewGameKeepsNoScoreNorAppleOfTheLast()
+        Dim f = StartGame()
+        PutApples(f, 23, 15)
+        Press(f, Keys.Left)
+        Tick(f)
+        SetField(f, "heady", 1)
+        Tick(f)
+        ClickStart(f)
+        Dim apple(,) As Integer = Field(f, "apple"), location(,) As Integer = Field(f, "apple_location")
+        Dim leftover = CType(apple.Clone(), Integer(,))
+        For i = 1 To 10
+            leftover(location(i, 1), location(i, 2)) = 0
+        Next
+        Assert.Equal(0, leftover.Cast(Of Integer)().Sum())
+        Dim expected = "score : " & (1 + 10 * apple(23, 15))
+        Tick(f)
+        Assert.Equal(expected, f.Controls("Label1").Text)
+    End Sub
 End Class
