@@ -55,6 +55,8 @@ Public Class Form1
 
             PictureBox1.BackgroundImage = bmp1 : PictureBox1.Image = bmp
         End If
+        g.Dispose() : g2.Dispose()
+        If PictureBox1.Image IsNot bmp Then bmp.Dispose()
         Label3.Text = "click to start"
     End Sub
 
@@ -156,7 +158,10 @@ Public Class Form1
         For i = 2 To snake_length
             g.FillRectangle(Brushes.LightGreen, dataline(i, 1) * 20 - 20 + 2, dataline(i, 2) * 20 - 20 + 2, 19, 19)
         Next
+        g.Dispose()
+        Dim shown As Image = PictureBox1.Image
         PictureBox1.Image = bmp
+        If shown IsNot Nothing Then shown.Dispose()
 
         score = score + 1
 
@@ -194,10 +199,13 @@ Public Class Form1
         Timer1.Interval = Timer1.Interval * 0.8
         For i = 1 To 10
             ' j is 1..1440, one value per cell of the 45x32 grid. The row is (j-1)\45+1, so j=1440
-            ' gives row 32. The column is (j-1) Mod 45 + 1, which is 1..45.
-            j = Int(Rnd() * 1440) + 1
-            m = Int((j - 1) / 45) + 1
-            n = (j - 1) Mod 45 + 1
+            ' gives row 32. The column is (j-1) Mod 45 + 1, which is 1..45. A cell that already
+            ' holds an apple is picked again.
+            Do
+                j = Int(Rnd() * 1440) + 1
+                m = Int((j - 1) / 45) + 1
+                n = (j - 1) Mod 45 + 1
+            Loop While apple(n, m) > 0
             apple(n, m) = 1
             apple_location(i, 1) = n : apple_location(i, 2) = m
         Next

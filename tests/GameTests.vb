@@ -103,11 +103,12 @@ Public Class GameTests
         Dim f = StartGame()
         PutApples(f, 30, 20)
         Tick(f)
+        Dim board As PictureBox = f.Controls("PictureBox1"), shown = board.Image
         Tick(f)
+        Assert.Throws(Of ArgumentException)(Function() shown.Width) ' the replaced frame is disposed
         Assert.Equal("24,15", Head(f))
         Assert.Equal("score : 2", f.Controls("Label1").Text)
         Assert.Equal("apple : 1", f.Controls("Label3").Text)
-        Dim board As PictureBox = f.Controls("PictureBox1")
         Assert.Equal(Color.Pink.ToArgb(), CellColor(board.Image, 24, 15))
         Assert.Equal(Color.LightGreen.ToArgb(), CellColor(board.Image, 23, 15))
         Assert.Equal(Color.Red.ToArgb(), CellColor(board.Image, 30, 20))
@@ -155,13 +156,14 @@ Public Class GameTests
         Next
     End Sub
 
-    <Fact> Sub ApplesLandOnEveryColumnOfTheBoard()
+    <Fact> Sub ApplesLandOnTenCellsAcrossTheBoard()
         Dim f = StartGame()
         Dim columns As New HashSet(Of Integer)
-        For game = 1 To 100
+        For game = 1 To 200
             GameTimer(f).Enabled = False
             ClickStart(f)
-            Dim location(,) As Integer = Field(f, "apple_location")
+            Dim location(,) As Integer = Field(f, "apple_location"), apple(,) As Integer = Field(f, "apple")
+            Assert.Equal(10, apple.Cast(Of Integer)().Sum()) ' no two apples share a cell
             For i = 1 To 10
                 Assert.InRange(location(i, 1), 1, 45)
                 Assert.InRange(location(i, 2), 1, 32)
